@@ -87,6 +87,7 @@ Partial Class Personalizacion
         Me.cb_btl.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
         Me.cb_btl.Font = New System.Drawing.Font("Microsoft Sans Serif", 12.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.cb_btl.ForeColor = System.Drawing.SystemColors.WindowText
+        Me.cb_btl.Items.AddRange(New Object() {"9600", "19200", "57600", "115200"})
         Me.cb_btl.Location = New System.Drawing.Point(307, 38)
         Me.cb_btl.Margin = New System.Windows.Forms.Padding(4)
         Me.cb_btl.Name = "cb_btl"
@@ -165,6 +166,7 @@ Partial Class Personalizacion
         Me.cb_ckh.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
         Me.cb_ckh.Font = New System.Drawing.Font("Microsoft Sans Serif", 12.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.cb_ckh.ForeColor = System.Drawing.SystemColors.WindowText
+        Me.cb_ckh.Items.AddRange(New Object() {"1", "2", "3", "4", "5", "6", "7", "8", "9", "10", "11", "12", "13", "14", "15", "16", "17", "18", "19", "20"})
         Me.cb_ckh.Location = New System.Drawing.Point(74, 36)
         Me.cb_ckh.Margin = New System.Windows.Forms.Padding(4)
         Me.cb_ckh.Name = "cb_ckh"

@@ -44,6 +44,7 @@ Public Class Personalizacion
 
 #Region "Eventos Form"
     Private Sub Command1_Click(sender As Object, e As EventArgs) Handles Command1.Click
+        Abrir()
     End Sub
 
     Private Sub Command2_Click(sender As Object, e As EventArgs) Handles Command2.Click

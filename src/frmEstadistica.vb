@@ -24,7 +24,7 @@ Public Class frmEstadistica
 
         ' Timestamp name, each part padded to two digits (9 gives 09); two exports in the same
         ' second share a name, so the later one overwrites.
-        Dim nombrearchivo = "C:\LogPadronNFC\" & Year(Now).ToString.PadLeft(2, "0"c) & Month(Now).ToString.PadLeft(2, "0"c) & Day(Now).ToString.PadLeft(2, "0"c) &
+        Dim nombrearchivo = "C:\LogPadronNFC\" & Year(Now).ToString.PadLeft(2, "0"c) & Month(Now).ToString.PadLeft(2, "0"c) & Now.Day.ToString.PadLeft(2, "0"c) &
                         Hour(Now).ToString.PadLeft(2, "0"c) & Minute(Now).ToString.PadLeft(2, "0"c) & Second(Now).ToString.PadLeft(2, "0"c) & ".txt"
         Dim archivo As New StreamWriter(nombrearchivo)
         Dim cantRow As Integer = dtgLista.Rows.Count
