@@ -1,7 +1,9 @@
 -- Esquema y catálogos de Peaje_TKZ_Padron (SQL Server). Se corre sobre esa base:
 --   sqlcmd -d Peaje_TKZ_Padron -i db/Padron.sql
+-- Las claves de UsuarioTipo y Municipio son texto: frmUsuario elige el renglón de esas listas
+-- con el texto de la clave (SelectedValue = row(...).ToString).
 CREATE TABLE UsuarioTipo (
-    UsuarioTipoID INT NOT NULL PRIMARY KEY,
+    UsuarioTipoID VARCHAR(10) NOT NULL PRIMARY KEY,
     Descripcion NVARCHAR(50) NOT NULL,
     Activo BIT NOT NULL DEFAULT 1
 )
@@ -45,7 +47,7 @@ CREATE TABLE Domicilio (
 )
 GO
 CREATE TABLE Municipio (
-    MunicipioID INT NOT NULL PRIMARY KEY,
+    MunicipioID VARCHAR(10) NOT NULL PRIMARY KEY,
     EstadoID INT NOT NULL,
     Municipio NVARCHAR(100) NOT NULL
 )
@@ -102,10 +104,10 @@ CREATE TABLE PadronNFC (
     Fecha DATETIME NOT NULL DEFAULT GETDATE()
 )
 GO
-INSERT INTO UsuarioTipo (UsuarioTipoID, Descripcion, Activo) VALUES (1, N'Administrador', 1)
-INSERT INTO UsuarioTipo (UsuarioTipoID, Descripcion, Activo) VALUES (3, N'Operador', 1)
-INSERT INTO UsuarioTipo (UsuarioTipoID, Descripcion, Activo) VALUES (4, N'Supervisor', 1)
-INSERT INTO UsuarioTipo (UsuarioTipoID, Descripcion, Activo) VALUES (8, N'Personalizador', 1)
+INSERT INTO UsuarioTipo (UsuarioTipoID, Descripcion, Activo) VALUES ('1', N'Administrador', 1)
+INSERT INTO UsuarioTipo (UsuarioTipoID, Descripcion, Activo) VALUES ('3', N'Operador', 1)
+INSERT INTO UsuarioTipo (UsuarioTipoID, Descripcion, Activo) VALUES ('4', N'Supervisor', 1)
+INSERT INTO UsuarioTipo (UsuarioTipoID, Descripcion, Activo) VALUES ('8', N'Personalizador', 1)
 INSERT INTO Usuario (UsuarioID, UsuarioTipoID, Nombre, ApellidoPaterno, ApellidoMaterno, Contrasena, Activo) VALUES (1001, 1, N'ADMINISTRADOR', N'DEL', N'PADRON', '2468', 1)
 INSERT INTO TipoTag (TipoTagID, Descripcion) VALUES (97, N'Prepago')
 INSERT INTO TipoTag (TipoTagID, Descripcion) VALUES (98, N'Exento')
@@ -114,7 +116,7 @@ INSERT INTO Lector (LectorID, Descripcion) VALUES (1, N'Lector MIFARE serial')
 INSERT INTO Autopista (CasetaID, Caseta) VALUES (1, N'Caseta Principal')
 INSERT INTO Dispositivo (Dispositivo, SerialSuperior, SerialInferior, Velocidad, Activo) VALUES ('NFC', 1, 0, 19200, 1)
 INSERT INTO Carril (CarrilID, EstadoID, DiasVigencia) VALUES (1, 15, 30)
-INSERT INTO Municipio (MunicipioID, EstadoID, Municipio) VALUES (1, 15, N'Toluca')
-INSERT INTO Municipio (MunicipioID, EstadoID, Municipio) VALUES (2, 15, N'Metepec')
-INSERT INTO Municipio (MunicipioID, EstadoID, Municipio) VALUES (3, 15, N'Zinacantepec')
+INSERT INTO Municipio (MunicipioID, EstadoID, Municipio) VALUES ('1', 15, N'Toluca')
+INSERT INTO Municipio (MunicipioID, EstadoID, Municipio) VALUES ('2', 15, N'Metepec')
+INSERT INTO Municipio (MunicipioID, EstadoID, Municipio) VALUES ('3', 15, N'Zinacantepec')
 GO

@@ -5,12 +5,49 @@ Imports System.Threading
 <Assembly: CollectionBehavior(DisableTestParallelization:=True)>
 
 ''' <summary>
+''' Las pruebas que usan la base comparten el sustituto de SQL Server, con una base nueva.
+''' </summary>
+<CollectionDefinition("Base")>
+Public Class Base
+    Implements ICollectionFixture(Of Servidor)
+End Class
+
+Public Class Servidor
+    Implements IDisposable
+    Private ReadOnly _servidor As Process
+
+    Public Sub New()
+        ' Un puerto libre, para no chocar con el programa abierto en 14330; Conexion.xml lo sigue.
+        Dim libre As New Net.Sockets.TcpListener(Net.IPAddress.Loopback, 0)
+        libre.Start()
+        Dim puerto As Integer = CType(libre.LocalEndpoint, Net.IPEndPoint).Port
+        libre.Stop()
+        Dim conexion As String = Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "Conexion.xml")
+        File.WriteAllText(conexion, Text.RegularExpressions.Regex.Replace(File.ReadAllText(conexion), "127\.0\.0\.1,\d+", "127.0.0.1," & puerto))
+        Dim base As String = Path.Combine(Path.GetTempPath(), "padron-" & Guid.NewGuid().ToString("N") & ".db")
+        Dim inicio As New ProcessStartInfo("dotnet", String.Format("""{0}"" {1} ""{2}"" ""{3}""",
+            Path.Combine(Raiz, "stubs", "SqlServer", "bin", "SqlServerStub.dll"), puerto, base, Path.Combine(Raiz, "db", "Padron.sql")))
+        inicio.UseShellExecute = False
+        inicio.RedirectStandardOutput = True
+        _servidor = Process.Start(inicio)
+        Do
+            Dim linea As String = _servidor.StandardOutput.ReadLine()
+            If linea Is Nothing Then Throw New Exception("El sustituto de SQL Server no arrancó.")
+            If linea.Contains("listening") Then Exit Do
+        Loop
+        _servidor.StandardOutput.ReadToEndAsync()
+    End Sub
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        _servidor.Kill()
+    End Sub
+End Class
+
+''' <summary>
 ''' Lo que comparten las pruebas: el sustituto de SQL Server con una base nueva (una vez por
 ''' corrida), la tarjeta del lector sustituto, y la espera de formularios y mensajes.
 ''' </summary>
 Public Module Entorno
-    Private ReadOnly _candado As New Object
-    Private _servidor As Process
     Public ReadOnly Raiz As String = BuscarRaiz()
     ''' <summary>
     ''' Textos de los mensajes que las pruebas cerraron, en orden.
@@ -24,25 +61,6 @@ Public Module Entorno
         Loop
         Return carpeta
     End Function
-
-    Public Sub IniciarBase()
-        SyncLock _candado
-            If _servidor IsNot Nothing Then Return
-            Dim base As String = Path.Combine(Path.GetTempPath(), "padron-" & Guid.NewGuid().ToString("N") & ".db")
-            Dim inicio As New ProcessStartInfo("dotnet", String.Format("""{0}"" 14330 ""{1}"" ""{2}""",
-                Path.Combine(Raiz, "stubs", "SqlServer", "bin", "SqlServerStub.dll"), base, Path.Combine(Raiz, "db", "Padron.sql")))
-            inicio.UseShellExecute = False
-            inicio.RedirectStandardOutput = True
-            _servidor = Process.Start(inicio)
-            Do
-                Dim linea As String = _servidor.StandardOutput.ReadLine()
-                If linea Is Nothing Then Throw New Exception("El sustituto de SQL Server no arrancó.")
-                If linea.Contains("listening") Then Exit Do
-            Loop
-            _servidor.StandardOutput.ReadToEndAsync()
-            AddHandler AppDomain.CurrentDomain.ProcessExit, Sub() _servidor.Kill()
-        End SyncLock
-    End Sub
 
     Public Function Consulta(ByVal sql As String) As DataTable
         Dim datos As DataSet = New Negocio.ConexionDatos().ObtenerFuenteDeDatos(sql)
@@ -102,6 +120,16 @@ Public Module Entorno
     End Sub
 
     ''' <summary>
+    ''' Abre la ventana hija T con el menú de la ventana principal.
+    ''' </summary>
+    Public Function AbrirMenu(Of T As Form)(ByVal menu As ToolStripMenuItem) As T
+        menu.PerformClick()
+        Dim forma As T = Application.OpenForms.OfType(Of T)().Single(Function(f) Not f.IsDisposed)
+        Esperar(Function() forma.Visible)
+        Return forma
+    End Function
+
+    ''' <summary>
     ''' Cierra, mientras dura la prueba, cada cuadro de mensaje que se abra y guarda su texto.
     ''' </summary>
     Public Function CerrarMensajes() As IDisposable
@@ -126,4 +154,26 @@ Public Module Entorno
         Dim metodo As String = If(contenido, "OnCellContentClick", "OnCellClick")
         GetType(DataGridView).GetMethod(metodo, BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(tabla, {New DataGridViewCellEventArgs(columna, fila)})
     End Sub
+End Module
+
+Public Module Sesion
+    ''' <summary>
+    ''' Entra con el usuario del script (1001, 2468) y devuelve la ventana principal abierta.
+    ''' </summary>
+    Public Function IniciarSesion(Optional ByVal login As Padron.frmLogin = Nothing) As Padron.MDIPrincipal
+        For Each abierta As Form In Application.OpenForms.OfType(Of Padron.MDIPrincipal)().ToList()
+            abierta.Dispose()
+        Next
+        If login Is Nothing Then
+            login = New Padron.frmLogin
+            login.Show()
+        End If
+        login.txtUsr.Text = "1001"
+        login.txtPws.Text = "2468"
+        login.OK.PerformClick()
+        Assert.True(login.IsDisposed)
+        Dim principal As Padron.MDIPrincipal = Application.OpenForms.OfType(Of Padron.MDIPrincipal)().Single(Function(f) Not f.IsDisposed)
+        Esperar(Function() principal.Visible)
+        Return principal
+    End Function
 End Module
