@@ -105,15 +105,20 @@ Public Class TarjetasTests
         Assert.True(forma.dtgLista.Rows.Count > 0)
 
         ' Ver detalles: la lista completa, su cuenta y la exportación.
-        Environment.SetEnvironmentVariable("PATH", Path.Combine(Raiz, "stubs", "Notepad", "bin") & ":" & Environment.GetEnvironmentVariable("PATH"))
         Dim detalle As String = ""
         Dim inicio As Date = Now.AddSeconds(-1)
+        Dim fallo As Exception = Nothing
         AlAbrir(Of frmEstadistica)(Sub(estadistica)
                                        detalle = estadistica.lblEstadistica.Text
-                                       Enlace(estadistica.LinkLabel1)
+                                       Try
+                                           Enlace(estadistica.LinkLabel1)
+                                       Catch ex As Exception
+                                           fallo = ex
+                                       End Try
                                        estadistica.Close()
                                    End Sub)
         Enlace(forma.LinkLabel1)
+        Assert.Null(fallo)
         Assert.Equal("Total Tags Procesados " & total, detalle)
         ' Sin Windows, "C:\LogPadronNFC\" queda en el nombre del archivo, en la carpeta actual.
         Dim archivo As String = Directory.GetFiles(".", "*LogPadronNFC*").Single(Function(a) File.GetLastWriteTime(a) >= inicio)
