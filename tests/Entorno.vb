@@ -44,8 +44,8 @@ Public Class Servidor
 End Class
 
 ''' <summary>
-''' Lo que comparten las pruebas: el sustituto de SQL Server con una base nueva (una vez por
-''' corrida), la tarjeta del lector sustituto, y la espera de formularios y mensajes.
+''' Lo que comparten las pruebas: consultas a la base, la tarjeta del lector sustituto, y la
+''' espera de formularios y mensajes.
 ''' </summary>
 Public Module Entorno
     Public ReadOnly Raiz As String = BuscarRaiz()

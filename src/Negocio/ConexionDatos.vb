@@ -134,14 +134,10 @@ Namespace Global.Negocio
 
         Private Function Ejecutar(ByVal comando As SqlCommand) As Exception
             Try
-                comando.Connection = _conexion
-                _conexion.Open()
-                comando.ExecuteNonQuery()
+                Escalar(comando)
                 Return Nothing
             Catch ex As Exception
                 Return ex
-            Finally
-                CerrarDatos()
             End Try
         End Function
 
