@@ -48,8 +48,7 @@ Public Class frmPadron
                 ' Sort and the name filter both depend on the alias Nombre in the query.
                 _dvListaNegra.Sort = "Nombre"
                 dgUsuarioNegra.DataSource = _dvListaNegra
-                ' Adds the "btn" column after binding, so it sits after the data columns and
-                ' Cells(0) and Cells(1) stay TagID and ResidenteID.
+                ' Adds the "btn" column after binding.
                 GenerarFormatoGridListaNegra(dgUsuarioNegra)
             End If
         Catch ex As Exception
@@ -146,10 +145,10 @@ Public Class frmPadron
             If indice >= 0 Then
                 Select Case proceso
                     Case "btn"
-                        ' Column positions follow the select order: 0 is TagID, 1 is ResidenteID.
-                        dgUsuarioNegra.CurrentCell = dgUsuarioNegra.Rows(indice).Cells(0)
+                        ' The columns are read by the names the query gives them.
+                        dgUsuarioNegra.CurrentCell = dgUsuarioNegra.Rows(indice).Cells("TagID")
                         _tagIDEdicion = dgUsuarioNegra.CurrentCell.Value
-                        dgUsuarioNegra.CurrentCell = dgUsuarioNegra.Rows(indice).Cells(1)
+                        dgUsuarioNegra.CurrentCell = dgUsuarioNegra.Rows(indice).Cells("ResidenteID")
                         _residenteIDEdicion = dgUsuarioNegra.CurrentCell.Value
 
                         ' An expired tag can be edited only while its resident has Activo=1.

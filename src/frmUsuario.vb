@@ -179,6 +179,7 @@ Public Class frmUsuario
         Me.txtTelefono.Text = limpiar
         Me.txtEmail.Text = limpiar
         Me.txtPlacas.Text = limpiar
+        CrearTablaPlacas()
         Me.txtComprobanteDomicilio.Text = limpiar
         Me.txtComprobanteINE.Text = limpiar
     End Sub

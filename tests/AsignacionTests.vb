@@ -88,11 +88,17 @@ Public Class AsignacionTests
         Dim otra As String = Tarjeta(880005, Exento, anterior.Encriptar())
         Dim vencidas As Integer = 0
         AlAbrir(Of frmPadron)(Sub(padron)
+                                  padron.TabControl1.SelectedTab = padron.TabListaNegra
                                   padron.TextBox1.Text = "RENUEVA"
                                   vencidas = padron.dgUsuarioNegra.Rows.Count
                                   Clic(padron.dgUsuarioNegra, padron.dgUsuarioNegra.Columns("btn").Index, 0)
+                                  ' Si Editar no cerró el padrón, el usuario sale con Salir.
+                                  padron.Button1.PerformClick()
                               End Sub)
-        forma.btnBlanca.PerformClick()
+        Using CerrarMensajes()
+            forma.btnBlanca.PerformClick()
+        End Using
+        Assert.Empty(Mensajes)
         Assert.Equal(1, vencidas)
         Assert.Equal({folio.ToString, id.ToString, "RENUEVATAGPRUEBA"}, {forma.txtTagID.Text, forma.txtUsrID.Text, forma.txtNombre.Text})
         Esperar(Function() forma.lblEstatus.Text.Contains("Tag asociado a otro residente."))

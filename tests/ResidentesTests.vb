@@ -42,6 +42,26 @@ Public Class ResidentesTests
         Assert.True(File.Exists(Path.Combine("C:\Comprobante\", Path.GetFileName(documento))))
         Assert.Equal("", forma.txtNombre.Text)
 
+        ' El siguiente residente, en la misma apertura, lleva solo sus placas.
+        forma.txtNombre.Text = "PEDRO"
+        forma.txtPaterno.Text = "ALTA"
+        forma.txtMaterno.Text = "SEGUNDO"
+        forma.txtFechaNacimiento.Text = "04051990"
+        forma.txtCalle.Text = "HIDALGO"
+        forma.txtColonia.Text = "SUR"
+        forma.txtComprobanteDomicilio.Text = documento
+        forma.txtComprobanteINE.Text = documento
+        AlAbrir(Of frmPlcas)(Sub(placas)
+                                 placas.txtPlacas1.Text = "MNO456"
+                                 placas.btnAgregar.PerformClick()
+                             End Sub)
+        forma.btnPlcas.PerformClick()
+        Using CerrarMensajes()
+            forma.btnGuardar.PerformClick()
+        End Using
+        Assert.Equal("", forma.txtEstatus.Text)
+        Assert.Equal("MNO456", Consulta("select D.Placas from Residente R Inner Join Domicilio D On R.ResidenteID=D.ResidenteID where R.Nombre='PEDRO' and R.ApellidoPaterno='ALTA'").Rows(0)(0))
+
         ' El mismo nombre otra vez es un duplicado.
         forma.txtNombre.Text = "LUCIA"
         forma.txtPaterno.Text = "ALTA"
