@@ -16,7 +16,6 @@ dotnet build -v q "$raiz/src/Padron.vbproj"
 programa="$raiz/src/bin/Debug/net48"
 cp "$raiz/stubs/MasterRD/libMasterRD.so" "$raiz/stubs/user32/user32.DLL" "$programa/"
 cp -p "$raiz/stubs/Notepad/bin/Notepad.exe" "$trabajo/"
-[ -e "$trabajo/tarjeta.txt" ] || cp "$raiz/stubs/MasterRD/tarjeta-fabrica.txt" "$trabajo/tarjeta.txt"
 dotnet "$raiz/stubs/SqlServer/bin/SqlServerStub.dll" 14330 "$trabajo/padron.db" "$raiz/db/Padron.sql" &
 servidor=$!
 trap 'kill $servidor' EXIT

@@ -3,6 +3,11 @@
 Module Notepad
     Sub Main(ByVal argumentos As String())
         For Each archivo As String In argumentos
+            ' Mono drops the backslashes of an unquoted argument, so C:\LogPadronNFC\<stamp>.txt, a
+            ' file of the current folder here, arrives without them.
+            If Not IO.File.Exists(archivo) Then
+                archivo = IO.Directory.GetFiles(".").First(Function(f) IO.Path.GetFileName(f).Replace("\", "") = archivo)
+            End If
             Console.Write(IO.File.ReadAllText(archivo))
         Next
     End Sub
