@@ -206,6 +206,7 @@ Public Class MDIPrincipal
             Dim usuarioID As Integer = _dataSetUsuario.Tables(0).Rows(0).Item("UsuarioID")
             If usuarioID <= 0 Then
                 MessageBox.Show("Usuario no válido.")
+                Exit Sub
             End If
 
             Dim frm As Padron.Personalizacion = Padron.Personalizacion.Instancia(usuarioID)
@@ -217,25 +218,35 @@ Public Class MDIPrincipal
         End Try
     End Sub
     Private Sub mnuActivacion_Click(sender As Object, e As EventArgs) Handles mnuActivacion.Click
-        Dim usuarioID As Integer = _dataSetUsuario.Tables(0).Rows(0).Item("UsuarioID")
-        If usuarioID <= 0 Then
-            MessageBox.Show("Usuario no válido.")
-        End If
+        Try
+            Dim usuarioID As Integer = _dataSetUsuario.Tables(0).Rows(0).Item("UsuarioID")
+            If usuarioID <= 0 Then
+                MessageBox.Show("Usuario no válido.")
+                Exit Sub
+            End If
 
-        Dim frm As Padron.frmInicializar = Padron.frmInicializar.Instancia(usuarioID)
-        frm.MdiParent = Me
-        frm.Show()
+            Dim frm As Padron.frmInicializar = Padron.frmInicializar.Instancia(usuarioID)
+            frm.MdiParent = Me
+            frm.Show()
+        Catch ex As Exception
+            MessageBox.Show(ex.Message)
+        End Try
     End Sub
 
     Private Sub mnuResidentes_Click(sender As Object, e As EventArgs) Handles mnuResidentes.Click
-        Dim usuarioID As Integer = _dataSetUsuario.Tables(0).Rows(0).Item("UsuarioID")
-        If usuarioID <= 0 Then
-            MessageBox.Show("Usuario no válido.")
-        End If
+        Try
+            Dim usuarioID As Integer = _dataSetUsuario.Tables(0).Rows(0).Item("UsuarioID")
+            If usuarioID <= 0 Then
+                MessageBox.Show("Usuario no válido.")
+                Exit Sub
+            End If
 
-        Dim frm As Padron.frmUsuario = Padron.frmUsuario.Instancia(usuarioID)
-        frm.MdiParent = Me
-        frm.Show()
+            Dim frm As Padron.frmUsuario = Padron.frmUsuario.Instancia(usuarioID)
+            frm.MdiParent = Me
+            frm.Show()
+        Catch ex As Exception
+            MessageBox.Show(ex.Message)
+        End Try
     End Sub
 
     Private Sub mnuAsignacion_Click(sender As Object, e As EventArgs) Handles mnuAsignacion.Click
@@ -243,6 +254,7 @@ Public Class MDIPrincipal
             Dim usuarioID As Integer = _dataSetUsuario.Tables(0).Rows(0).Item("UsuarioID")
             If usuarioID <= 0 Then
                 MessageBox.Show("Usuario no válido.")
+                Exit Sub
             End If
 
             Dim frm As Padron.frmAsignacionTag = Padron.frmAsignacionTag.Instancia(usuarioID)
@@ -262,6 +274,7 @@ Public Class MDIPrincipal
             Dim usuarioID As Integer = _dataSetUsuario.Tables(0).Rows(0).Item("UsuarioID")
             If usuarioID <= 0 Then
                 MessageBox.Show("Usuario no válido.")
+                Exit Sub
             End If
 
             Dim frm As New Padron.frmPadron

@@ -85,12 +85,14 @@ Public Class Personalizacion
         k = cb_ckh.SelectedIndex + 1   'obtengo el numero de puerto
         If (k = Nothing) Then
             lb_info.Text = "Selecciona un núm. de puerto."
+            Exit Sub
         End If
 
         Dim btl As Integer
-        btl = cb_btl.Text
+        btl = Val(cb_btl.Text)
         If (btl = Nothing) Then
             lb_info.Text = "Selecciona una velocidad de puerto."
+            Exit Sub
         End If
         tagval = rf_init_com(k, btl)
 
@@ -804,9 +806,10 @@ Public Class Personalizacion
         Dim llave As String
         Dim llaveOtorgante As String
 
-        ' `llave` comes from block 13, but it decides the key used to rewrite the block 7 trailer.
-        ' It also decides whether a stored folio is read. The UID is requested again before the
-        ' retry so the second authentication starts on a freshly selected card.
+        ' `llave` comes from block 13 and decides whether a stored folio is read; the block 4
+        ' probe below then sets it to sector 1's key, for the block 7 trailer. The UID is
+        ' requested again before the retry so the second authentication starts on a freshly
+        ' selected card.
         Dim lecturaRespuesta As String = ReaderPE4Sup.LeeTarjeta(True, "FFFFFFFFFFFF", 13, False)
         If Not Mid(lecturaRespuesta, 1, 2) = "OK" Then
             estatus = ReaderPE4Sup.SolicitaUID()
@@ -855,13 +858,12 @@ Public Class Personalizacion
                 lb_info.Text += Space(2) & ReaderPE4Sup.Estatus & vbCrLf
                 Exit Sub
             End If
-            llaveOtorgante = "F3CA6F13C60E"
+            llave = "F3CA6F13C60E"
         Else
-            llaveOtorgante = "FFFFFFFFFFFF"
+            llave = "FFFFFFFFFFFF"
         End If
 
-        ' This probe overwrites llaveOtorgante, so the block 11 trailer follows block 8's key. The
-        ' block 4 probe matters only when both keys fail there, which exits.
+        ' The block 11 trailer follows block 8's key.
         estatus = ReaderPE4Sup.LeeTarjeta(True, "FFFFFFFFFFFF", 8, False)
         If Not Mid(estatus, 1, 2) = "OK" Then
             estatus = ReaderPE4Sup.SolicitaUID()
@@ -1017,6 +1019,7 @@ Public Class Personalizacion
 
     Private Sub Personalizacion_FormClosing(sender As Object, e As FormClosingEventArgs) Handles Me.FormClosing
         _instancia = Nothing
+        Cerrar()
     End Sub
 
     Private Sub Button1_Click(sender As Object, e As EventArgs) Handles Button1.Click

@@ -609,6 +609,9 @@ Public Class frmAsignacionTag
             ' The row is saved only after the reader reports OK for the card write.
             _excepcion = _objetoDatos.Actualizar(_consulta)
             If _excepcion IsNot Nothing Then
+                ' Without the row, block 14 gets back what it held, so the card can be assigned
+                ' again.
+                ReaderPE4Sup.EscribeTarjeta(True, "XXXXXXXXXXXX", 14, Mid(bloque14a, 3), False)
                 lblEstatus.Text = "Falla al intentar guardar la asignación."
                 ReaderPE4Sup.Beep(5)
                 ReaderPE4Sup.Beep(5)
@@ -746,6 +749,7 @@ Public Class frmAsignacionTag
             dgUsuario.Columns(0).Width = 60
             dgUsuario.Columns(1).Width = 350
         Catch ex As Exception
+            MessageBox.Show(ex.Message)
         End Try
     End Sub
     ''' <summary>
@@ -810,7 +814,7 @@ Public Class frmAsignacionTag
             cbotTipoTag.DisplayMember = "Descripcion"
             cbotTipoTag.ValueMember = "TipoTagID"
         Catch ex As Exception
-
+            MessageBox.Show(ex.Message)
         End Try
 
     End Sub
@@ -899,16 +903,22 @@ Public Class frmAsignacionTag
         Else
             ' LIKE with * on both sides matches the text anywhere in Nombre. txtNombre is
             ' read-only, so this runs when code sets its Text, e.g. picking a row narrows the grid
-            ' to that name and clearing it restores the full list.
-            _dvLista.RowFilter = String.Format("{0} LIKE '*{1}*'", "Nombre", strUser)
+            ' to that name and clearing it restores the full list. Brackets make [, ], * and %
+            ' literal, and single quotes are doubled.
+            _dvLista.RowFilter = String.Format("{0} LIKE '*{1}*'", "Nombre", System.Text.RegularExpressions.Regex.Replace(strUser, "[\[\]\*%]", "[$0]").Replace("'", "''"))
         End If
     End Sub
     Private Sub EscuchaTags_Tick(sender As Object, e As EventArgs) Handles EscuchaTags.Tick
         ' The timer is stopped while a card is handled, because LeerTag can block on reader calls,
         ' Sleep pauses, message boxes and database queries. Without this, ticks could re-enter it.
-        ' The next poll comes 2000 ms after the previous one ends, not after it starts.
+        ' The next poll comes 2000 ms after the previous one ends, not after it starts. An error
+        ' while reading is shown and polling goes on.
         EscuchaTags.Stop()
-        LeerTag()
+        Try
+            LeerTag()
+        Catch ex As Exception
+            lblEstatus.Text = ex.Message
+        End Try
         EscuchaTags.Start()
     End Sub
 
@@ -949,6 +959,7 @@ Public Class frmAsignacionTag
         _tagIDEdicion = 0
         Dim formaPadron As New frmPadron()
         formaPadron.ShowDialog()
+        formaPadron.Dispose()
         ' Edit mode needs both IDs from frmPadron to be above zero.
         If formaPadron._residenteIDEdicion > 0 And formaPadron._tagIDEdicion > 0 Then
             _edicion = True
@@ -998,8 +1009,9 @@ Public Class frmAsignacionTag
 #Region "Fomulario"
     Private Sub frmAsignacionTag_FormClosing(sender As Object, e As FormClosingEventArgs) Handles MyBase.FormClosing
         ' Clearing the shared field lets the next Instancia call build a fresh form with a new
-        ' user.
+        ' user. The port is closed however the form closes.
         _instancia = Nothing
+        CerrarPuerto()
     End Sub
 #End Region
 

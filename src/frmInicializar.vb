@@ -99,10 +99,12 @@ Friend Class frmInicializar
         port_no = cb_ckh.SelectedIndex + 1
         If port_no = 0 Then
             lb_info.Text = "Selecciona un núm. de puerto."
+            Exit Sub
         End If
-        baud = CInt(cb_btl.Text)
+        baud = Val(cb_btl.Text)
         If baud = 0 Then
             lb_info.Text = "Selecciona una velocidad de puerto."
+            Exit Sub
         End If
         ret = rf_init_com(port_no, baud)
         If ret Then
@@ -1079,6 +1081,7 @@ Friend Class frmInicializar
 
     Private Sub frmInicializar_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
         _instancia = Nothing
+        Cerrar()
     End Sub
 
     Private Sub frmInicializar_MouseDown(ByVal sender As System.Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles MyBase.MouseDown

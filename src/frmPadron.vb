@@ -197,9 +197,9 @@ Public Class frmPadron
                 .RowFilter = CStr(True)
             End With
         Else
-            ' The * on both sides makes this a substring match, and single quotes are doubled so a
-            ' name like O'Neil stays inside the literal.
-            Dim _expresion As String = String.Format("{0} LIKE '*{1}*'", "Nombre", _filtro.Replace("'", "''"))
+            ' The * on both sides makes this a substring match. Brackets make [, ], * and % literal,
+            ' and single quotes are doubled so a name like O'Neil stays inside the literal.
+            Dim _expresion As String = String.Format("{0} LIKE '*{1}*'", "Nombre", System.Text.RegularExpressions.Regex.Replace(_filtro, "[\[\]\*%]", "[$0]").Replace("'", "''"))
             With _dvLista
                 .RowFilter = _expresion
             End With
@@ -222,7 +222,7 @@ Public Class frmPadron
                 .RowFilter = CStr(True)
             End With
         Else
-            Dim _expresion As String = String.Format("{0} LIKE '*{1}*'", "Nombre", _filtro.Replace("'", "''"))
+            Dim _expresion As String = String.Format("{0} LIKE '*{1}*'", "Nombre", System.Text.RegularExpressions.Regex.Replace(_filtro, "[\[\]\*%]", "[$0]").Replace("'", "''"))
             With _dvListaNegra
                 .RowFilter = _expresion
             End With
@@ -240,8 +240,8 @@ Public Class frmPadron
 #End Region
 
     ''' <summary>
-    ''' Only clicks in the "btn" column do anything. The row comes from CurrentCell, not from the
-    ''' event arguments.
+    ''' Only clicks on a row's "btn" cell do anything, not on its header. The row comes from
+    ''' CurrentCell, not from the event arguments.
     ''' </summary>
     Private Sub dgUsuarioNegra_CellClick(sender As Object, e As DataGridViewCellEventArgs) Handles dgUsuarioNegra.CellClick
         Try
@@ -251,7 +251,7 @@ Public Class frmPadron
             If dgUsuarioNegra.RowCount <= 0 Then
                 Return
             End If
-            If e.ColumnIndex < 0 Then
+            If e.ColumnIndex < 0 OrElse e.RowIndex < 0 Then
                 Return
             End If
             Dim nombre As String = dgUsuarioNegra.Columns(e.ColumnIndex).Name

@@ -23,9 +23,11 @@ Public Class frmPlcas
                 Return
             End If
 
+            ' Each press builds the list again from the boxes.
+            placas.Clear()
             If Not String.IsNullOrEmpty(txtPlacas1.Text) Then
                 ' Plate boxes force upper case, so a plate typed twice fails Add; the message
-                ' shows, the form stays open, and earlier entries remain.
+                ' shows and the form stays open for the plate to be corrected.
                 placas.Add(txtPlacas1.Text, txtObservacion1.Text)
 
             End If

@@ -75,6 +75,7 @@ Public Class frmUsuario
     End Sub
     Private Sub btnGuardar_Click(sender As Object, e As EventArgs) Handles btnGuardar.Click
         Dim _excepcion As Exception
+        Dim nuevo As Boolean = Not _edicion
         _excepcion = GuardarUsuario()
         If _excepcion IsNot Nothing Then
             txtEstatus.Text = _excepcion.Message
@@ -83,6 +84,8 @@ Public Class frmUsuario
         _excepcion = Nothing
         _excepcion = GuardarDomicilio()
         If _excepcion IsNot Nothing Then
+            'Un residente nuevo cuyo domicilio no se guardó se borra, para poder guardarlo otra vez
+            If nuevo Then _datos.Actualizar("Delete From Residente where ResidenteID=@residente", New SqlClient.SqlParameter("@residente", ObtenerMaxID()))
             txtEstatus.Text = _excepcion.Message
             Exit Sub
         End If
@@ -95,7 +98,7 @@ Public Class frmUsuario
         Dim fuente As String = ""
         With openFD
             .Title = "Selecciona un archivo."
-            .Filter = "Ficheros (*.PDF)|*.JPG|Todos los ficheros (*.*)|*.*"
+            .Filter = "Ficheros (*.PDF)|*.PDF|Todos los ficheros (*.*)|*.*"
             .Multiselect = False
             .CheckFileExists = False
             If .ShowDialog() = Windows.Forms.DialogResult.OK Then
@@ -226,7 +229,7 @@ Public Class frmUsuario
                                        "'" & Me.txtFechaNacimiento.Text & "'," &
                                        "'" & Me.cboSexo.Text & "'," &
                                        "" & Me.cboTipoUsuario.SelectedValue & "," &
-                                       1 & ")"
+                                       esActivo & ")"
             Dim active As Boolean = False
             If _edicion Then
                 _consulta = "Update Residente Set Activo=" & esActivo & ", Nombre='" & EscaparSql(Me.txtNombre.Text) & "',ApellidoPaterno='" & EscaparSql(Me.txtPaterno.Text) &
@@ -310,13 +313,17 @@ Public Class frmUsuario
             If _excepcion IsNot Nothing Then
                 Throw New Exception(_excepcion.Message)
             End If
-            'Copiar el documento al disco C:/Comprobante/
+            'Copiar el documento al disco C:/Comprobante/, si se eligió uno que existe
             Dim itemDirectory As String = "C:\Comprobante\"
 
-            Dim fi1 As New FileInfo(Me.txtComprobanteDomicilio.Text)
-            My.Computer.FileSystem.CopyFile(Me.txtComprobanteDomicilio.Text, Path.Combine(itemDirectory, fi1.Name), True)
-            fi1 = New FileInfo(Me.txtComprobanteINE.Text)
-            My.Computer.FileSystem.CopyFile(Me.txtComprobanteINE.Text, Path.Combine(itemDirectory, fi1.Name), True)
+            If File.Exists(Me.txtComprobanteDomicilio.Text) Then
+                Dim fi1 As New FileInfo(Me.txtComprobanteDomicilio.Text)
+                My.Computer.FileSystem.CopyFile(Me.txtComprobanteDomicilio.Text, Path.Combine(itemDirectory, fi1.Name), True)
+            End If
+            If File.Exists(Me.txtComprobanteINE.Text) Then
+                Dim fi1 As New FileInfo(Me.txtComprobanteINE.Text)
+                My.Computer.FileSystem.CopyFile(Me.txtComprobanteINE.Text, Path.Combine(itemDirectory, fi1.Name), True)
+            End If
 
             limpiar(String.Empty)
             Return Nothing
@@ -414,6 +421,7 @@ Public Class frmUsuario
     Private Sub btnPlcas_Click(sender As Object, e As EventArgs) Handles btnPlcas.Click
         Dim _frmPlacas As New frmPlcas
         _frmPlacas.ShowDialog()
+        _frmPlacas.Dispose()
         If _frmPlacas.placas Is Nothing Then
             MessageBox.Show("Lista de placas repetidas", "Aviso", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
             Return
@@ -493,6 +501,7 @@ Public Class frmUsuario
         _residenteID = 0
         Dim frm As New frmUsuarioConsulta
         frm.ShowDialog()
+        frm.Dispose()
         If frm._residenteID = 0 Then Exit Sub
         BuscarUsuario(frm._residenteID)
     End Sub

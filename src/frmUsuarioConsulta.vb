@@ -33,7 +33,7 @@ Public Class frmUsuarioConsulta
                 Me.GenerarFormatoGrid(dgUsuario)
             End If
         Catch ex As Exception
-
+            MessageBox.Show(ex.Message)
         End Try
     End Sub
 
@@ -69,7 +69,7 @@ Public Class frmUsuarioConsulta
             Dim Filas As Integer = 0
             Dim Estatus As Boolean
             For Columnas = 0 To grid.Columns.Count - 1
-                If Columnas > 0 Then
+                If grid.Columns(Columnas).Name = "Activo" Then
                     For Filas = 0 To grid.Rows.Count - 1
                         If Filas >= 0 Then
                             Estatus = grid.Rows(Filas).Cells(Columnas).Value
@@ -118,8 +118,8 @@ Public Class frmUsuarioConsulta
     Private Sub dgUsuario_CellClick(sender As Object, e As DataGridViewCellEventArgs) Handles dgUsuario.CellClick
         If dgUsuario IsNot Nothing Then
             If dgUsuario.RowCount > 0 Then
-                ' Columns 0 and 1 (ResidenteID, Activo) never trigger a lookup.
-                If e.ColumnIndex >= 2 Then
+                ' Columns 0 and 1 (ResidenteID, Activo) and the headers never trigger a lookup.
+                If e.ColumnIndex >= 2 AndAlso e.RowIndex >= 0 Then
                     Dim nombreColumna As String = dgUsuario.Columns(e.ColumnIndex).Name
                     ObtenerFilaGrid(nombreColumna)
                 End If

@@ -39,8 +39,10 @@ Namespace Global.Negocio
             Return Llenar(New SqlCommand(consulta), "Table")
         End Function
 
-        Public Function Actualizar(ByVal consulta As String) As Exception
-            Return Ejecutar(New SqlCommand(consulta))
+        Public Function Actualizar(ByVal consulta As String, ByVal ParamArray parametros As SqlParameter()) As Exception
+            Dim comando As New SqlCommand(consulta)
+            comando.Parameters.AddRange(parametros)
+            Return Ejecutar(comando)
         End Function
 
         Public Function Maximo(ByVal consulta As String, ByRef valorMaximo As Long) As Exception
