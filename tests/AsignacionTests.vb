@@ -45,6 +45,9 @@ Public Class AsignacionTests
         Dim principal As MDIPrincipal = IniciarSesion()
         Dim forma As frmAsignacionTag = AbrirMenu(Of frmAsignacionTag)(principal.mnuAsignacion)
         Assert.Equal("Puerto Abierto.", forma.lblEstatus.Text)
+        ' Sin residente elegido no se guarda, y la tarjeta no se queda con la vigencia.
+        Esperar(Function() forma.lblEstatus.Text = "Falla al intentar guardar la asignación.")
+        Assert.Equal(New String("0"c, 32), Bloque(ruta, 14))
         Dim fila As Integer = forma.dgUsuario.Rows.Cast(Of DataGridViewRow).Single(Function(r) CInt(r.Cells(0).Value) = id).Index
         Clic(forma.dgUsuario, 1, fila, contenido:=True)
         Assert.Equal(id.ToString, forma.txtUsrID.Text)
@@ -79,6 +82,8 @@ Public Class AsignacionTests
     Public Sub Renueva_la_vigencia_vencida_desde_el_padron()
         Dim folio As Long = 880004
         Dim id As Integer = NuevoResidente("RENUEVA")
+        NuevoResidente("REGRESA")
+        Ejecutar("Insert Into AsiganacionPadron(UsuarioID,TagID,TipoTagID,Activo,Vigencia,Usr) values (" & NuevoResidente("VIGENTE") & ",880006,98,1,'2099-01-01',1)")
         Ejecutar("Insert Into AsiganacionPadron(UsuarioID,TagID,TipoTagID,Activo,Vigencia,Usr) values (" & id & "," & folio & ",98,1,'2020-05-01',1)")
         Dim anterior As New Vigencia With {.DiaAlta = 1, .DiasActivacion = 1, .MesAlta = 204, .Fecha = New Date(2020, 5, 1), .Hora = "10:00:00"}
         Dim principal As MDIPrincipal = IniciarSesion()
@@ -87,22 +92,42 @@ Public Class AsignacionTests
         ' Una tarjeta con otro folio no es la del padrón elegido.
         Dim otra As String = Tarjeta(880005, Exento, anterior.Encriptar())
         Dim vencidas As Integer = 0
-        AlAbrir(Of frmPadron)(Sub(padron)
-                                  padron.TabControl1.SelectedTab = padron.TabListaNegra
-                                  padron.TextBox1.Text = "RENUEVA"
-                                  vencidas = padron.dgUsuarioNegra.Rows.Count
-                                  Clic(padron.dgUsuarioNegra, padron.dgUsuarioNegra.Columns("btn").Index, 0)
-                                  ' Si Editar no cerró el padrón, el usuario sale con Salir.
-                                  padron.Button1.PerformClick()
-                              End Sub)
+        Dim sinCoincidencias As Integer = -1
+        Dim fallo As Exception = Nothing
+        Dim editar As Action(Of frmPadron) = Sub(padron)
+                                                 padron.TabControl1.SelectedTab = padron.TabListaNegra
+                                                 ' *, %, [ y ] en los filtros se buscan como texto.
+                                                 Try
+                                                     padron.txtUsuarioID.Text = "RENUEVA*TAG"
+                                                     padron.TextBox1.Text = "RENUEVA["
+                                                     sinCoincidencias = padron.dgUsuario.Rows.Count + padron.dgUsuarioNegra.Rows.Count
+                                                 Catch ex As Exception
+                                                     fallo = ex
+                                                 End Try
+                                                 padron.TextBox1.Text = "RENUEVA"
+                                                 vencidas = padron.dgUsuarioNegra.Rows.Count
+                                                 Clic(padron.dgUsuarioNegra, padron.dgUsuarioNegra.Columns("btn").Index, 0)
+                                                 ' Si Editar no cerró el padrón, el usuario sale con Salir.
+                                                 padron.Button1.PerformClick()
+                                             End Sub
+        ' Un residente elegido antes deja visible Regresar.
+        Clic(forma.dgUsuario, 1, 0, contenido:=True)
+        AlAbrir(editar)
         Using CerrarMensajes()
             forma.btnBlanca.PerformClick()
         End Using
         Assert.Empty(Mensajes)
-        Assert.Equal(1, vencidas)
+        Assert.Null(fallo)
+        Assert.Equal({0, 1}, {sinCoincidencias, vencidas})
         Assert.Equal({folio.ToString, id.ToString, "RENUEVATAGPRUEBA"}, {forma.txtTagID.Text, forma.txtUsrID.Text, forma.txtNombre.Text})
         Esperar(Function() forma.lblEstatus.Text.Contains("Tag asociado a otro residente."))
 
+        ' Regresar deja la edición sin residente: el error al leer se muestra y la lectura sigue.
+        Assert.True(forma.PictureRegresar.Visible)
+        GetType(Control).GetMethod("OnClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(forma.PictureRegresar, {EventArgs.Empty})
+        Esperar(Function() forma.lblEstatus.Text.Contains("Double"))
+        AlAbrir(editar)
+        forma.btnBlanca.PerformClick()
         Dim tarjetaPadron As String = Tarjeta(folio, Exento, anterior.Encriptar())
         Esperar(Function() forma.lblEstatus.Text.Contains("Reasignado"))
         Assert.Equal("Tag: " & folio & " Reasignado a Usuario: " & id & " con éxito.", forma.lblEstatus.Text)

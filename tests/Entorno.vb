@@ -130,9 +130,10 @@ Public Module Entorno
     End Function
 
     ''' <summary>
-    ''' Cierra, mientras dura la prueba, cada cuadro de mensaje que se abra y guarda su texto.
+    ''' Cierra, mientras dura la prueba, cada cuadro de mensaje que se abra y guarda su texto; luego
+    ''' corre alCerrar, si se da.
     ''' </summary>
-    Public Function CerrarMensajes() As IDisposable
+    Public Function CerrarMensajes(Optional ByVal alCerrar As Action = Nothing) As IDisposable
         Mensajes.Clear()
         Dim reloj As New Windows.Forms.Timer With {.Interval = 50}
         AddHandler reloj.Tick, Sub()
@@ -140,6 +141,7 @@ Public Module Entorno
                                        If forma.GetType().Name <> "MessageBoxForm" OrElse Not forma.Visible Then Continue For
                                        Mensajes.Add(CStr(forma.GetType().GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(forma)))
                                        forma.Close()
+                                       If alCerrar IsNot Nothing Then alCerrar()
                                    Next
                                End Sub
         reloj.Start()

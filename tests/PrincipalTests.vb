@@ -41,6 +41,17 @@ Public Class PrincipalTests
                          {principal.mnuActivacion.Available, principal.mnuPersonalizacion.Available, principal.mnuResidentes.Available, principal.mnuAsignacion.Available})
             principal.Dispose()
         Next
+
+        ' Sin renglón de usuario (la ventana abierta sólo con el nombre) los menús avisan y no abren nada.
+        Dim sinUsuario As New MDIPrincipal("1001")
+        sinUsuario.Show()
+        Using CerrarMensajes()
+            sinUsuario.mnuActivacion.PerformClick()
+            sinUsuario.mnuResidentes.PerformClick()
+        End Using
+        Assert.Equal(2, Mensajes.Count)
+        Assert.Empty(sinUsuario.MdiChildren)
+        sinUsuario.Dispose()
     End Sub
 
     <Fact>

@@ -19,20 +19,30 @@ Public Class ResidentesTests
         forma.txtMaterno.Text = "NUEVA"
         forma.txtFechaNacimiento.Text = "02031985"
         forma.cboSexo.SelectedIndex = 1
-        forma.txtCalle.Text = "REFORMA"
         forma.NumericExterior.Value = 12
         forma.NumericInterior.Value = 3
         forma.txtColonia.Text = "CENTRO"
         forma.cboMunicipio.SelectedValue = "2"
         forma.txtComprobanteDomicilio.Text = documento
         forma.txtComprobanteINE.Text = documento
+        ' Una placa repetida se avisa; corregida, la lista se agrega.
         AlAbrir(Of frmPlcas)(Sub(placas)
                                  placas.txtPlacas1.Text = "ABC123"
+                                 placas.txtPlacas2.Text = "ABC123"
+                                 placas.btnAgregar.PerformClick()
                                  placas.txtPlacas2.Text = "XYZ789"
                                  placas.btnAgregar.PerformClick()
+                                 If Mensajes.Count > 1 Then placas.btnCancelar.PerformClick()
                              End Sub)
-        forma.btnPlcas.PerformClick()
+        Using CerrarMensajes()
+            forma.btnPlcas.PerformClick()
+        End Using
+        Assert.Single(Mensajes)
         Assert.Equal("ABC123,XYZ789", forma.txtPlacas.Text)
+        ' Sin calle no se guarda, y al completarla el alta se repite.
+        forma.btnGuardar.PerformClick()
+        Assert.Equal("Calle vacio", forma.txtEstatus.Text)
+        forma.txtCalle.Text = "REFORMA"
         Using CerrarMensajes()
             forma.btnGuardar.PerformClick()
         End Using
@@ -42,15 +52,13 @@ Public Class ResidentesTests
         Assert.True(File.Exists(Path.Combine("C:\Comprobante\", Path.GetFileName(documento))))
         Assert.Equal("", forma.txtNombre.Text)
 
-        ' El siguiente residente, en la misma apertura, lleva solo sus placas.
+        ' El siguiente residente, en la misma apertura, lleva solo sus placas, y ningún documento.
         forma.txtNombre.Text = "PEDRO"
         forma.txtPaterno.Text = "ALTA"
         forma.txtMaterno.Text = "SEGUNDO"
         forma.txtFechaNacimiento.Text = "04051990"
         forma.txtCalle.Text = "HIDALGO"
         forma.txtColonia.Text = "SUR"
-        forma.txtComprobanteDomicilio.Text = documento
-        forma.txtComprobanteINE.Text = documento
         AlAbrir(Of frmPlcas)(Sub(placas)
                                  placas.txtPlacas1.Text = "MNO456"
                                  placas.btnAgregar.PerformClick()
@@ -59,7 +67,7 @@ Public Class ResidentesTests
         Using CerrarMensajes()
             forma.btnGuardar.PerformClick()
         End Using
-        Assert.Equal("", forma.txtEstatus.Text)
+        Assert.Equal({"Alta con éxito"}, Mensajes)
         Assert.Equal("MNO456", Consulta("select D.Placas from Residente R Inner Join Domicilio D On R.ResidenteID=D.ResidenteID where R.Nombre='PEDRO' and R.ApellidoPaterno='ALTA'").Rows(0)(0))
 
         ' El mismo nombre otra vez es un duplicado.

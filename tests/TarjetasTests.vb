@@ -54,6 +54,22 @@ Public Class TarjetasTests
         Assert.Equal(folio, CLng(filas.Rows(0)("Folio")))
         Assert.Equal(97, filas.Rows(0)("TipoTagID"))
         Assert.Equal(folio, New Folio().DesEncriptar(Right(Bloque(tarjeta, 13), 12)))
+
+        ' Otra tarjeta, con la llave del sistema sólo en el sector 3: cada trailer se escribe con la
+        ' llave de su propio sector.
+        Dim aMedias As String = PonerTarjeta()
+        File.WriteAllText(aMedias, File.ReadAllText(aMedias).Replace("MIFARE 1A2B3C4D", "MIFARE 2B3C4D5E"))
+        Dim lector As New IBDual
+        lector.SolicitaUID()
+        Assert.Equal("OK", lector.EscribeTarjeta(True, "FFFFFFFFFFFF", 15, "F3CA6F13C60EFF078069FFFFFFFFFFFF", False))
+        ' Un aviso de error quita la tarjeta, para que no se intente otra vez.
+        Using CerrarMensajes(AddressOf QuitarTarjeta)
+            Esperar(Function() Consulta("select * from PadronNFC where TagID='725372254'").Rows.Count > 0)
+        End Using
+        For Each trailer As Integer In {7, 11, 15}
+            Assert.Equal("F3CA6F13C60EFF078069FFFFFFFFFFFF", Bloque(aMedias, trailer))
+        Next
+        Assert.Equal(New String("0"c, 32), Bloque(aMedias, 4))
         principal.Close()
     End Sub
 
