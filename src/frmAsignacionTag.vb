@@ -893,7 +893,7 @@ Public Class frmAsignacionTag
         AbrirPuerto()
 
     End Sub
-    Private Sub txtUsuarioID_TextChanged(sender As Object, e As EventArgs) Handles txtNombre.TextChanged
+    Private Sub txtNombre_TextChanged(sender As Object, e As EventArgs) Handles txtNombre.TextChanged
         Dim strUser As String
 
         strUser = txtNombre.Text.TrimStart.TrimEnd
@@ -992,10 +992,10 @@ Public Class frmAsignacionTag
 
 #Region "Eventos de foco"
 
-    Private Sub txtUsuarioID_GotFocus(sender As Object, e As EventArgs) Handles txtNombre.GotFocus
+    Private Sub txtNombre_GotFocus(sender As Object, e As EventArgs) Handles txtNombre.GotFocus
         ObtenerFoco(sender, e)
     End Sub
-    Private Sub txtUsuarioID_LostFocus(sender As Object, e As EventArgs) Handles txtNombre.LostFocus
+    Private Sub txtNombre_LostFocus(sender As Object, e As EventArgs) Handles txtNombre.LostFocus
         PerderFoco(sender, e)
     End Sub
     Private Sub txtTagID_GotFocus(sender As Object, e As EventArgs) Handles txtTagID.GotFocus

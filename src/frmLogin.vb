@@ -78,7 +78,7 @@ Public Class frmLogin
 
     End Sub
 
-    Private Sub txtpasswird_KeyPress(sender As Object, e As System.Windows.Forms.KeyPressEventArgs) Handles txtPws.KeyPress
+    Private Sub txtPws_KeyPress(sender As Object, e As System.Windows.Forms.KeyPressEventArgs) Handles txtPws.KeyPress
         If e.KeyChar = Chr(13) Then
             e.Handled = True
             OK_Click(sender, e)
@@ -97,7 +97,7 @@ Public Class frmLogin
         Me.txtEstatus.Text = String.Empty
     End Sub
 
-    Private Sub txtusuario_KeyPress(sender As Object, e As KeyPressEventArgs) Handles txtUsr.KeyPress
+    Private Sub txtUsr_KeyPress(sender As Object, e As KeyPressEventArgs) Handles txtUsr.KeyPress
         SimularTab(e)
     End Sub
 
