@@ -20,8 +20,8 @@ Public Class Personalizacion
     ''' </summary>
     Private _llaveFabrica As String = "FFFFFFFFFFFF"
     Private _llaveTKZ As String = "F3CA6F13C60E"
-    Private _llaVeSector As Char = "A"
-    Private _arrayBloues As ArrayList
+    Private _llaveSector As Char = "A"
+    Private _arrayBloques As ArrayList
     Private _lecturaTarjeta As String
     Private _lecturaBloqueLlaveCEM As String
     Private _hayPresenciaTag As Boolean = False
@@ -65,10 +65,10 @@ Public Class Personalizacion
     ''' Later calls ignore the argument. FormClosing clears the instance so the next call builds a
     ''' fresh form.
     ''' </summary>
-    Public Shared Function Instancia(ByVal usurio As String) As Personalizacion
+    Public Shared Function Instancia(ByVal usuario As String) As Personalizacion
         If _instancia Is Nothing Then
             _instancia = New Personalizacion(1)
-            _usuarioID = usurio
+            _usuarioID = usuario
         End If
 
         Return _instancia
@@ -148,13 +148,13 @@ Public Class Personalizacion
 
     ''' <summary>
     ''' Tries blocks 15, 11 and 7 in order and stops at the first success. Returns True when a block
-    ''' reads with _llaveTKZ, and also when the card request fails. If _arrayBloues has not been
+    ''' reads with _llaveTKZ, and also when the card request fails. If _arrayBloques has not been
     ''' filled by CargaInicial, the loop throws and False is returned.
     ''' </summary>
-    Private Function EstaInicialiada() As Boolean
+    Private Function EstaInicializada() As Boolean
         Dim estaInicializada1y2 As Boolean = False
         Try
-            For Each bloque As Int16 In _arrayBloues
+            For Each bloque As Int16 In _arrayBloques
 
                 'Buscar tarjeta
                 Dim excepcion As System.Exception
@@ -377,7 +377,7 @@ Public Class Personalizacion
 
     ''' <summary>
     ''' AbrirPuerto relies on the _objetoDatos created by the catalog loads before it. If the caseta
-    ''' catalog is empty, the method exits before _arrayBloues is filled.
+    ''' catalog is empty, the method exits before _arrayBloques is filled.
     ''' </summary>
     Private Sub CargaInicial()
         _folio = New Folio
@@ -404,10 +404,10 @@ Public Class Personalizacion
         cboDestino.DisplayMember = "Caseta"
         cboDestino.SelectedIndex = 0
 
-        _arrayBloues = New ArrayList
-        _arrayBloues.Add(15)
-        _arrayBloues.Add(11)
-        _arrayBloues.Add(7)
+        _arrayBloques = New ArrayList
+        _arrayBloques.Add(15)
+        _arrayBloques.Add(11)
+        _arrayBloques.Add(7)
         ' Requires at least three TipoTag rows, or setting the index throws.
         cboTipoTag.SelectedIndex = 2
 
@@ -603,7 +603,7 @@ Public Class Personalizacion
     ''' The card receives the encrypted string, while txtFolio shows the plain number. Unchecked
     ''' mode returns "", which makes Timer1_Tick stop.
     ''' </summary>
-    Private Function ObterFolio() As String
+    Private Function ObtenerFolio() As String
         Dim folioEncriptado As String = ""
         ' Reset first so any failure leaves _consecutivo at 0.
         _consecutivo = 0
@@ -937,7 +937,7 @@ Public Class Personalizacion
         If pasada = False Then
             ' Only new cards get a folio. An empty result means manual mode or a failed MAX query,
             ' and it stops here. By then the trailers may already carry the new key.
-            Dim folio As String = ObterFolio()
+            Dim folio As String = ObtenerFolio()
             ' The encrypted folio is left-padded with zeros to 32 hex characters, one full 16-byte
             ' block.
             If String.IsNullOrEmpty(folio) Then

@@ -12,7 +12,7 @@ Imports Ensamblado
 Public Class frmAsignacionTag
 #Region "Declaraciones"
     Dim _consecutivo As Long = 0
-    Public _dllEncripado As Ensamblado.EncriptadoNFC
+    Public _dllEncriptado As Ensamblado.EncriptadoNFC
     Dim _folio As Folio
     Dim _vigencia As Vigencia
     ''' <summary>
@@ -89,12 +89,12 @@ Public Class frmAsignacionTag
     ''' Esta es la llave que se usará para leer los sectores.
     ''' </summary>
     ''' <remarks></remarks>
-    Dim _llaVeSector As Char = "A"
+    Dim _llaveSector As Char = "A"
     ''' <summary>
     ''' Contendrá el bloque que se leerá.
     ''' </summary>
     ''' <remarks></remarks>
-    Dim _arrayBloues As ArrayList
+    Dim _arrayBloques As ArrayList
     ''' <summary>
     ''' Contendrá el UID, dispositivo USB.
     ''' </summary>
@@ -152,12 +152,12 @@ Public Class frmAsignacionTag
     ''' </summary>
     ''' <returns></returns>
     ''' <remarks></remarks>
-    Public Shared Function Instancia(ByVal usurio As Integer) As frmAsignacionTag
+    Public Shared Function Instancia(ByVal usuario As Integer) As frmAsignacionTag
         ' A new form is built only when none exists. Any other call returns the open one and
         ' ignores the user argument.
         If _instancia Is Nothing Then
             _instancia = New frmAsignacionTag
-            _usuarioID = usurio
+            _usuarioID = usuario
         End If
 
         Return _instancia
@@ -320,16 +320,16 @@ Public Class frmAsignacionTag
 
                 ' The three blocks are joined, then split into two 36-character pieces: characters
                 ' 1 to 36 and 37 to 72.
-                Block8 = _dllEncripado.DecAAscii(Mid(BlockRecuperado, 1, 36))
-                Block9 = _dllEncripado.DecAAscii(Mid(BlockRecuperado, 37, 36))
+                Block8 = _dllEncriptado.DecAAscii(Mid(BlockRecuperado, 1, 36))
+                Block9 = _dllEncriptado.DecAAscii(Mid(BlockRecuperado, 37, 36))
 
-                _dllEncripado.DesEncSaldos(Block8, Block9)
+                _dllEncriptado.DesEncSaldos(Block8, Block9)
 
                 Dim identificadorEncontrado As Boolean = False
                 ' The card type decoded by DesEncSaldos must equal the combo's TipoTagID. The
                 ' combo only lists TipoTagID 98.
                 Dim tipoTag As Integer = CType(cbotTipoTag.SelectedValue, Integer)
-                If tipoTag = _dllEncripado.P2TpoTaj Then
+                If tipoTag = _dllEncriptado.P2TpoTaj Then
                     Return "OK"
                 Else
                     Return "Tipo tag no válido."
@@ -881,7 +881,7 @@ Public Class frmAsignacionTag
         _dvListaTag = New DataView
         _folio = New Folio
         _vigencia = New Vigencia
-        _dllEncripado = New Ensamblado.EncriptadoNFC
+        _dllEncriptado = New Ensamblado.EncriptadoNFC
         ' Creamos nueva instancia del objeto ConexionDatos.
         _objetoDatos = New Negocio.ConexionDatos(True, 1)
 
@@ -1006,7 +1006,7 @@ Public Class frmAsignacionTag
     End Sub
 #End Region
 
-#Region "Fomulario"
+#Region "Formulario"
     Private Sub frmAsignacionTag_FormClosing(sender As Object, e As FormClosingEventArgs) Handles MyBase.FormClosing
         ' Clearing the shared field lets the next Instancia call build a fresh form with a new
         ' user. The port is closed however the form closes.

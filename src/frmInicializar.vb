@@ -22,10 +22,10 @@ Friend Class frmInicializar
     ''' first 12 digits of the trailer literal in Timer1_Tick and the first Cb_KeyActual entry.
     ''' </summary>
     Private _llaveControles As String = "F3CA6F13C60E"
-    Private _llaVeSector As Char = "A"c
+    Private _llaveSector As Char = "A"c
 
     'bloques en donde se graban los valores de las tarjetas
-    Private _arrayBloues As ArrayList
+    Private _arrayBloques As ArrayList
 
     Private _lecturaTarjeta As String
     Private _lecturaBloqueLlaveEVDARIA As String
@@ -79,10 +79,10 @@ Friend Class frmInicializar
     ''' Returns the single open form. The user name is stored only when the form is first created.
     ''' Later calls ignore it until FormClosing clears _instancia.
     ''' </summary>
-    Public Shared Function Instancia(ByVal usurio As String) As frmInicializar
+    Public Shared Function Instancia(ByVal usuario As String) As frmInicializar
         If _instancia Is Nothing Then
             _instancia = New frmInicializar
-            _usuario = usurio
+            _usuario = usuario
         End If
         Return _instancia
     End Function
@@ -546,16 +546,16 @@ Friend Class frmInicializar
         IniciarTimer(CheckBox1.Checked)
     End Sub
     ''' <summary>
-    ''' Returns True when any trailer in _arrayBloues (15, 11, 7) can be read with _llaveControles.
+    ''' Returns True when any trailer in _arrayBloques (15, 11, 7) can be read with _llaveControles.
     ''' A failed request also returns True and ends the loop.
     ''' </summary>
-    Private Function EstaInicialiada() As Boolean
+    Private Function EstaInicializada() As Boolean
         Dim inicializada As Boolean = False
         Try
 
             ' Each block gets a fresh request, because a failed authentication on the previous
             ' block leaves the card needing selection.
-            For Each kg As Short In _arrayBloues
+            For Each kg As Short In _arrayBloques
                 Dim e2 As Exception = IniciarRequest()
                 If Not e2 Is Nothing Then
                     inicializada = True
@@ -918,12 +918,12 @@ Friend Class frmInicializar
         cb_ckh.SelectedIndex = 0
         cb_btl.SelectedIndex = 1
 
-        ' These are the trailer blocks of sectors 3, 2 and 1, in the order EstaInicialiada checks
+        ' These are the trailer blocks of sectors 3, 2 and 1, in the order EstaInicializada checks
         ' them.
-        _arrayBloues = New ArrayList
-        _arrayBloues.Add(15)
-        _arrayBloues.Add(11)
-        _arrayBloues.Add(7)
+        _arrayBloques = New ArrayList
+        _arrayBloques.Add(15)
+        _arrayBloques.Add(11)
+        _arrayBloques.Add(7)
 
         Cb_KeyActual.Items.Clear()
 

@@ -6,10 +6,10 @@ Imports System.IO
 Public Class frmUsuario
     'Altas de usuario y domicilio y placas.
 
-    Public Shared Function Instancia(usurio As String) As frmUsuario
+    Public Shared Function Instancia(usuario As String) As frmUsuario
         If _instancia Is Nothing Then
             _instancia = New frmUsuario
-            _usuario = usurio
+            _usuario = usuario
         End If
 
         Return _instancia
@@ -57,7 +57,7 @@ Public Class frmUsuario
     End Function
 #End Region
 
-#Region "Clicl"
+#Region "Click"
     Private Sub btnCancelar_Click(sender As Object, e As EventArgs) Handles btnCancelar.Click
         Me.Close()
     End Sub
