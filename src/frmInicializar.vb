@@ -705,31 +705,31 @@ Friend Class frmInicializar
     ''' </summary>
     Private Function IniciarRequest() As Exception
         Dim ret As Integer
-        Dim temp1 As Short
+        Dim tipoTarjeta As Short
         Dim SNrBytes(200) As Byte
         txtLectura.Text = ""
-        Dim temp2 As Byte
+        Dim longitudSerie As Byte
 
         Try
-            ret = rf_request(0, &H52, temp1)
+            ret = rf_request(0, &H52, tipoTarjeta)
             If ret Then
                 lb_info.Text = "Request Fail!"
                 Throw New Exception(lb_info.Text)
             End If
-            ret = rf_anticoll(0, 4, SNrBytes(0), temp2)
+            ret = rf_anticoll(0, 4, SNrBytes(0), longitudSerie)
             If ret Then
                 lb_info.Text = "Anticollision Fail!"
                 Throw New Exception(lb_info.Text)
             End If
             Dim SNrRead As String = ""
-            ' temp2 is the UID byte count. With zero bytes the string is empty and Long.Parse
-            ' throws, and that exception is returned like the other failures.
-            Dim length As Integer = temp2 - 1
+            ' With a UID of zero bytes the string is empty and Long.Parse throws, and that
+            ' exception is returned like the other failures.
+            Dim length As Integer = longitudSerie - 1
             For i = 0 To length
                 SNrRead = SNrRead & Microsoft.VisualBasic.Right("00" & Hex(SNrBytes(i)), 2)
             Next
             txtNumeroSerie.Text = Long.Parse(SNrRead, NumberStyles.HexNumber)
-            ret = rf_select(0, SNrBytes(0), 4, temp2)
+            ret = rf_select(0, SNrBytes(0), 4, longitudSerie)
             If ret Then
                 lb_info.Text = "Select card fail!"
                 Throw New Exception(lb_info.Text)
@@ -989,10 +989,10 @@ Friend Class frmInicializar
         If Not CheckBox1.Checked Then Exit Sub
         Dim length As Object = Nothing
         Dim ret As Integer
-        Dim temp1 As Short
+        Dim tipoTarjeta As Short
         Dim atq(200) As Byte
         Dim snr(200) As Byte
-        Dim temp2 As Byte
+        Dim longitudSerie As Byte
         Dim serieMifare As String = ""
         Dim numeroSerie As String = ""
 
@@ -1032,20 +1032,20 @@ Friend Class frmInicializar
                 End If
                 ' &H52 is the ISO 14443A wake-up request, which also reaches halted cards. A
                 ' failure here only means no card is in the field yet.
-                ret = rf_request(0, &H52, temp1)
+                ret = rf_request(0, &H52, tipoTarjeta)
 
                 If ret Then
                     lb_info.Text = "Buscando Tarjeta..."
                     Exit Sub
                 End If
-                ret = rf_anticoll(0, 4, atq(0), temp2)
+                ret = rf_anticoll(0, 4, atq(0), longitudSerie)
                 If ret Then
                     lb_info.Text = "Buscando Tarjeta..."
                     Exit Sub
                 End If
 
                 'Numero de Serie del Tag
-                Dim length1 As Integer = temp2 - 1
+                Dim length1 As Integer = longitudSerie - 1
                 serieMifare = ""
                 For i = 0 To length1
                     serieMifare = serieMifare & Microsoft.VisualBasic.Right("00" & Hex(atq(i)), 2)
