@@ -467,7 +467,7 @@ Public Class frmAsignacionTag
         ' The tag number comes from the last 12 characters of LecturaTag, decrypted by _folio.
         ' That number becomes TagID in AsiganacionPadron.
         Dim bloque14 As String = Microsoft.VisualBasic.Right(ReaderPE4Sup.LecturaTag, 12)
-        Dim TagSecuencia As Long = CLng(_folio.DesEncriptar(bloque14))
+        Dim TagSecuencia As Long = _folio.DesEncriptar(bloque14)
 
         ' In edit mode the card must match both the resident and the tag picked in frmPadron. A
         ' stored value of 0 skips that comparison.

@@ -191,7 +191,7 @@ Public Class frmPadron
 
     Private Sub txtUsuarioID_TextChanged(sender As Object, e As EventArgs) Handles txtUsuarioID.TextChanged
         Dim _filtro As String = Me.txtUsuarioID.Text.TrimStart.TrimEnd
-        If CStr(_filtro) = String.Empty Or _filtro.Length = 0 Then
+        If _filtro = String.Empty Or _filtro.Length = 0 Then
             With _dvLista
                 ' CStr(True) gives the filter expression "True", which shows every row.
                 .RowFilter = CStr(True)
@@ -217,7 +217,7 @@ Public Class frmPadron
 
     Private Sub TextBox1_TextChanged(sender As Object, e As EventArgs) Handles TextBox1.TextChanged
         Dim _filtro As String = Me.TextBox1.Text.TrimStart.TrimEnd
-        If CStr(_filtro) = String.Empty Or _filtro.Length = 0 Then
+        If _filtro = String.Empty Or _filtro.Length = 0 Then
             With _dvListaNegra
                 .RowFilter = CStr(True)
             End With
