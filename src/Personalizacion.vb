@@ -79,7 +79,6 @@ Public Class Personalizacion
 
     Private Sub Abrir()
         Dim k As Integer
-        Dim bytes(200) As Byte
         Dim tagval As Integer
         lb_info.Text = ""
         k = cb_ckh.SelectedIndex + 1   'obtengo el numero de puerto
@@ -428,7 +427,6 @@ Public Class Personalizacion
         End If
 
         Dim k As Integer
-        Dim bytes(200) As Byte
         Dim tagval As Integer
 
         lb_info.Text = ""
@@ -608,8 +606,6 @@ Public Class Personalizacion
         ' Reset first so any failure leaves _consecutivo at 0.
         _consecutivo = 0
         Try
-            Dim chekFolioAutomaticoAnteriorTemp As String = String.Empty
-
             Dim chekFolioAutomaticoTemp As Boolean = chekFolioAutomatico.Checked
 
             Dim excepcion As System.Exception = Nothing
@@ -784,12 +780,8 @@ Public Class Personalizacion
             End If
         End If
 
-        Dim reader_tagType As String = String.Empty
-        Dim reader_lecturaTag As String = String.Empty
-        Dim reader_counterType As Integer = 0
         Dim pasada As Boolean = False
 
-        Dim reader_lectura As String = ""
         ReaderPE4Sup.Estatus = String.Empty
 
         ReaderPE4Sup.LecturaTag = ""

@@ -184,7 +184,6 @@ Public Class frmAsignacionTag
             lblEstatus.Text = "NFC inactivo."
             Exit Sub
         End If
-        Dim Buffer As Byte() = New Byte(200) {}
         lblEstatus.Text = ""
         Port = 0
         ' The upper serial port wins. The lower one is used only when the upper value is zero or
@@ -209,15 +208,14 @@ Public Class frmAsignacionTag
         EscuchaTags.Start()
     End Sub
     Private Sub LeerTag()
-        Dim Device, R As Integer                            'Device adress,Return value
-        Dim Uid, PicType, PicNum As Short                   ' Card UID
+        Dim R As Integer                                    'Return value
+        Dim Uid As Short                                    ' Card UID
         Dim Type As Byte                                    ' Card TYpe
         Dim Buffer As Byte() = New Byte(200) {}             ''Card  Buffer
         Dim Snr As Byte() = New Byte(200) {}                'Card Serial No
         Dim PicCount As Object = Nothing                    'Block count
         Dim str As String = ""                              'store the uid
         Dim str1 As String = ""                             'store the a serial number
-        Dim Addr, Addr1, Addr2 As Short                     'Address to be read or write
         _hayPresenciaTag = False
         ' The return code must be 0 before any card is read. A nonzero value here is shown as the
         ' port not being open.
@@ -290,9 +288,6 @@ Public Class frmAsignacionTag
             Return "Tag en blanco"
         End If
 
-        Dim iukcode As String = ""
-        Dim identificador As String = ""
-
         Try
             ''Aqui es donde se detecta si el TAG esta presente en el lector
 
@@ -325,7 +320,6 @@ Public Class frmAsignacionTag
 
                 _dllEncriptado.DesEncSaldos(Block8, Block9)
 
-                Dim identificadorEncontrado As Boolean = False
                 ' The card type decoded by DesEncSaldos must equal the combo's TipoTagID. The
                 ' combo only lists TipoTagID 98.
                 Dim tipoTag As Integer = CType(cbotTipoTag.SelectedValue, Integer)
@@ -419,11 +413,6 @@ Public Class frmAsignacionTag
     End Function
     Private Sub EscribirTag()
         '' La idea es que dependiendo del dato de la llave cambie 
-        Dim huboError As Exception = Nothing
-        Dim generarTagUsuario As Boolean = True
-        Dim valido As Boolean = False
-        Dim iukcode As String = ""
-        Dim identificador As String = ""
         _consecutivo = 0
 
         Dim identificadorEncontrado As Boolean = False

@@ -93,7 +93,6 @@ Friend Class frmInicializar
     End Sub
     Private Sub Command1_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles Command1.Click
         Dim port_no, baud, ret As Integer
-        Dim atq(200) As Byte
         lb_info.Text = ""
         ' The first port item, "1", is index 0, so the port number is the index plus one.
         port_no = cb_ckh.SelectedIndex + 1
@@ -389,11 +388,6 @@ Friend Class frmInicializar
             Return
         End If
 
-        Dim ret As System.String = String.Empty
-        Dim Numero_Serie_Tarjeta As String = String.Empty
-        Dim Estatus_Leido As Integer = 0
-        Dim TX_Llave As String = ""
-
         ReaderPE4Sup.Estatus = String.Empty
         If Mid(ReaderPE4Sup.SolicitaUID, 1, 2) <> "OK" Then
             lb_info.Text &= Space(2) & ReaderPE4Sup.Estatus & vbCrLf
@@ -629,8 +623,6 @@ Friend Class frmInicializar
 
             txtNumeroSerie.Text = String.Empty
 
-            Dim id As Integer = 0
-
             lblEstadistica.Text = "Núm. de Tags procesados: " & _objetoDatos.ContabilizarTags()
 
         Catch ex As Exception
@@ -826,7 +818,6 @@ Friend Class frmInicializar
     ''' </summary>
     Private Function EscribirBloque(ByVal bloque As Integer, ByRef modoInicializacion As String) As String
 
-        Dim TagSNRInicialmente As String = String.Empty
         Dim ex As Exception = Nothing
         Try
             Dim msgError As String = String.Empty
@@ -840,7 +831,6 @@ Friend Class frmInicializar
             ' _llaveControles is tried first. A full 32-digit read means the block is already set,
             ' and nothing is written.
             ex = IniciarLectura(_llaveControles, bloque, lecturaTag:=lecturaLlave)
-            TagSNRInicialmente = _llaveControles
             If Not ex Is Nothing Then msgError = ex.Message
 
             If msgError.Trim.Length > 0 Then
@@ -858,7 +848,6 @@ Friend Class frmInicializar
                     msgError = ex.Message
                     Return msgError
                 End If
-                TagSNRInicialmente = _llaveFabrica
             ElseIf msgError.Trim.Length = 0 And lecturaLlave.Trim.Length = 32 Then
                 modoInicializacion = _llaveControles
                 Return "ok"
@@ -943,7 +932,6 @@ Friend Class frmInicializar
     ''' Overwrites one block with 32 zero digits, using llave for both the read and the write.
     ''' </summary>
     Private Function Inicializar(ByVal bloque As Integer, ByVal llave As String) As String
-        Dim TagSNRInicialmente As String = String.Empty
         Dim ex As Exception = Nothing
         Dim cadena As String = "00000000000000000000000000000000"
         Try

@@ -32,8 +32,6 @@ Public Class frmLogin
         'Validar datos.
         Me.txtEstatus.Text = String.Empty
 
-        Dim _validado As Boolean = True
-
         ' Checks run in order, empty user, empty password, then numeric, and only the first
         ' failure is shown, with focus sent to that field.
         If txtUsr.Text.Length <= 0 Then

@@ -91,7 +91,6 @@ Public Class frmPadron
             If grid.Name = "dgUsuario" Then
                 Return
             End If
-            Dim _numeroColumnas As Integer = grid.ColumnCount
             ' Each call appends another button column. The name "btn" is what
             ' ObtenerFilaGridListaNegra acts on.
             Dim _button As New DataGridViewButtonColumn()
@@ -118,7 +117,6 @@ Public Class frmPadron
             If grid.Name = "dgUsuario" Then
                 Return
             End If
-            Dim numeroColumnas As Integer = grid.ColumnCount
             Dim button As New DataGridViewButtonColumn()
 
             grid.Columns.Add(button)

@@ -230,7 +230,6 @@ Public Class frmUsuario
                                        "'" & Me.cboSexo.Text & "'," &
                                        "" & Me.cboTipoUsuario.SelectedValue & "," &
                                        esActivo & ")"
-            Dim active As Boolean = False
             If _edicion Then
                 _consulta = "Update Residente Set Activo=" & esActivo & ", Nombre='" & EscaparSql(Me.txtNombre.Text) & "',ApellidoPaterno='" & EscaparSql(Me.txtPaterno.Text) &
                     "',ApellidoMaterno='" & EscaparSql(txtMaterno.Text) & "',FechaNacimiento='" & txtFechaNacimiento.Text & "',Sexo='" & Me.cboSexo.Text &
@@ -428,7 +427,6 @@ Public Class frmUsuario
 
         End If
         Dim kv As KeyValuePair(Of String, String)
-        Dim observacion As String = ""
         For Each kv In _frmPlacas.placas
             Dim itemRow As DataRow = _dataSetPlacas.Tables(0).NewRow
             itemRow("Placa") = kv.Key

@@ -52,8 +52,6 @@ Public Class frmUsuarioConsulta
                 .Columns("Interior").Width = 60
             End With
 
-            Dim iCont As Integer = 0
-            iCont = grid.ColumnCount
             Dim dgBoton As New DataGridViewButtonColumn
             grid.Columns.Add(dgBoton)
             dgBoton.HeaderText = "Accion"
