@@ -802,10 +802,10 @@ Public Class Personalizacion
         ' probe below then sets it to sector 1's key, for the block 7 trailer. The UID is
         ' requested again before the retry so the second authentication starts on a freshly
         ' selected card.
-        Dim lecturaRespuesta As String = ReaderPE4Sup.LeeTarjeta(True, "FFFFFFFFFFFF", 13, False)
+        Dim lecturaRespuesta As String = ReaderPE4Sup.LeeTarjeta(True, _llaveFabrica, 13, False)
         If Not Mid(lecturaRespuesta, 1, 2) = "OK" Then
             estatus = ReaderPE4Sup.SolicitaUID()
-            lecturaRespuesta = ReaderPE4Sup.LeeTarjeta(True, "F3CA6F13C60E", 13, False)
+            lecturaRespuesta = ReaderPE4Sup.LeeTarjeta(True, _llaveTKZ, 13, False)
             If Not Mid(lecturaRespuesta, 1, 2) = "OK" Then
                 ReaderPE4Sup.Beep(5)
                 ReaderPE4Sup.Beep(5)
@@ -817,16 +817,16 @@ Public Class Personalizacion
                 ReaderPE4Sup.LecturaTag = ""
                 Exit Sub
             End If
-            llave = "F3CA6F13C60E"
+            llave = _llaveTKZ
         Else
-            llave = "FFFFFFFFFFFF"
+            llave = _llaveFabrica
         End If
 
         _consecutivo = 0
         ' Only a card whose block 13 opened with the non-factory key can already hold a folio. The
         ' last 12 characters of that read are decrypted. If the folio is positive and already in
         ' PadronNFC, pasada skips writing a new folio and the same number is saved again.
-        If llave = "F3CA6F13C60E" And ReaderPE4Sup.LecturaTag.Substring(0, 2) = "OK" Then
+        If llave = _llaveTKZ And ReaderPE4Sup.LecturaTag.Substring(0, 2) = "OK" Then
             Dim folioEncriptado As String = Strings.Right(ReaderPE4Sup.LecturaTag, 12)
             Dim folioStr As Long = _folio.DesEncriptar(folioEncriptado)
             txtFolio.Text = folioStr
@@ -837,10 +837,10 @@ Public Class Personalizacion
         End If
 
         'Encriptando la llave
-        estatus = ReaderPE4Sup.LeeTarjeta(True, "FFFFFFFFFFFF", 4, False)
+        estatus = ReaderPE4Sup.LeeTarjeta(True, _llaveFabrica, 4, False)
         If Not Mid(estatus, 1, 2) = "OK" Then
             estatus = ReaderPE4Sup.SolicitaUID()
-            estatus = ReaderPE4Sup.LeeTarjeta(True, "F3CA6F13C60E", 4, False)
+            estatus = ReaderPE4Sup.LeeTarjeta(True, _llaveTKZ, 4, False)
             If Not Mid(estatus, 1, 2) = "OK" Then
                 ReaderPE4Sup.Beep(5)
                 ReaderPE4Sup.Beep(5)
@@ -850,16 +850,16 @@ Public Class Personalizacion
                 lb_info.Text += Space(2) & ReaderPE4Sup.Estatus & vbCrLf
                 Exit Sub
             End If
-            llave = "F3CA6F13C60E"
+            llave = _llaveTKZ
         Else
-            llave = "FFFFFFFFFFFF"
+            llave = _llaveFabrica
         End If
 
         ' The block 11 trailer follows block 8's key.
-        estatus = ReaderPE4Sup.LeeTarjeta(True, "FFFFFFFFFFFF", 8, False)
+        estatus = ReaderPE4Sup.LeeTarjeta(True, _llaveFabrica, 8, False)
         If Not Mid(estatus, 1, 2) = "OK" Then
             estatus = ReaderPE4Sup.SolicitaUID()
-            estatus = ReaderPE4Sup.LeeTarjeta(True, "F3CA6F13C60E", 8, False)
+            estatus = ReaderPE4Sup.LeeTarjeta(True, _llaveTKZ, 8, False)
             If Not Mid(estatus, 1, 2) = "OK" Then
                 ReaderPE4Sup.Beep(5)
                 ReaderPE4Sup.Beep(5)
@@ -869,17 +869,17 @@ Public Class Personalizacion
                 lb_info.Text += Space(2) & ReaderPE4Sup.Estatus & vbCrLf
                 Exit Sub
             End If
-            llaveOtorgante = "F3CA6F13C60E"
+            llaveOtorgante = _llaveTKZ
         Else
-            llaveOtorgante = "FFFFFFFFFFFF"
+            llaveOtorgante = _llaveFabrica
         End If
 
         Dim llaveImportante As String
 
-        Dim lecturaRespuesta2 As String = ReaderPE4Sup.LeeTarjeta(True, "FFFFFFFFFFFF", 12, False)
+        Dim lecturaRespuesta2 As String = ReaderPE4Sup.LeeTarjeta(True, _llaveFabrica, 12, False)
         If Not Mid(lecturaRespuesta2, 1, 2) = "OK" Then
             estatus = ReaderPE4Sup.SolicitaUID()
-            lecturaRespuesta2 = ReaderPE4Sup.LeeTarjeta(True, "F3CA6F13C60E", 12, False)
+            lecturaRespuesta2 = ReaderPE4Sup.LeeTarjeta(True, _llaveTKZ, 12, False)
             If Not Mid(lecturaRespuesta2, 1, 2) = "OK" Then
                 ReaderPE4Sup.Beep(5)
                 ReaderPE4Sup.Beep(5)
@@ -890,23 +890,23 @@ Public Class Personalizacion
                 lb_info.Text += Space(2) & ReaderPE4Sup.Estatus & vbCrLf
                 Exit Sub
             End If
-            llaveImportante = "F3CA6F13C60E"
+            llaveImportante = _llaveTKZ
         Else
-            llaveImportante = "FFFFFFFFFFFF"
+            llaveImportante = _llaveFabrica
         End If
 
         ' Each trailer write happens only when that sector still opened with the factory key. Once
         ' the trailer is written, the sector opens only with the 12-hex key at the start of the
         ' trailer value. The key-A layout is trailer bytes 0-5, as noted in IniciarEscritura.
-        If llave = "FFFFFFFFFFFF" Then 'Llave Fabrica
+        If llave = _llaveFabrica Then 'Llave Fabrica
             ReaderPE4Sup.EscribeTarjeta(True, llave, 7, "F3CA6F13C60EFF078069FFFFFFFFFFFF", False)
         End If
 
-        If llaveOtorgante = "FFFFFFFFFFFF" Then 'Llave Fabrica
+        If llaveOtorgante = _llaveFabrica Then 'Llave Fabrica
             ReaderPE4Sup.EscribeTarjeta(True, llaveOtorgante, 11, "F3CA6F13C60EFF078069FFFFFFFFFFFF", False)
         End If
 
-        If llaveImportante = "FFFFFFFFFFFF" Then 'Llave Fabrica
+        If llaveImportante = _llaveFabrica Then 'Llave Fabrica
             ReaderPE4Sup.EscribeTarjeta(True, llaveImportante, 15, "F3CA6F13C60EFF078069FFFFFFFFFFFF", False)
         End If
 
@@ -939,7 +939,7 @@ Public Class Personalizacion
             '16 digitos
 
             'Escribiendo el Folio
-            estatus = ReaderPE4Sup.EscribeTarjeta(True, "F3CA6F13C60E", 13, folio.PadLeft(32, "0"), False)
+            estatus = ReaderPE4Sup.EscribeTarjeta(True, _llaveTKZ, 13, folio.PadLeft(32, "0"), False)
             If Not Mid(estatus, 1, 2) = "OK" Then
                 lb_info.Text += Space(2) & ReaderPE4Sup.Estatus & vbCrLf
                 MsgBox("Error Write")
@@ -948,21 +948,21 @@ Public Class Personalizacion
         End If
 
 
-        estatus = ReaderPE4Sup.EscribeTarjeta(True, "F3CA6F13C60E", 4, "0".PadLeft(32, "0"), False)
+        estatus = ReaderPE4Sup.EscribeTarjeta(True, _llaveTKZ, 4, "0".PadLeft(32, "0"), False)
         If Not Mid(estatus, 1, 2) = "OK" Then
             lb_info.Text += Space(2) & ReaderPE4Sup.Estatus & vbCrLf
             MsgBox("Error Write")
             Exit Sub
         End If
 
-        estatus = ReaderPE4Sup.EscribeTarjeta(True, "F3CA6F13C60E", 5, "0".PadLeft(32, "0"), False)
+        estatus = ReaderPE4Sup.EscribeTarjeta(True, _llaveTKZ, 5, "0".PadLeft(32, "0"), False)
         If Not Mid(estatus, 1, 2) = "OK" Then
             lb_info.Text += Space(2) & ReaderPE4Sup.Estatus & vbCrLf
             MsgBox("Error Write")
             Exit Sub
         End If
 
-        estatus = ReaderPE4Sup.EscribeTarjeta(True, "F3CA6F13C60E", 6, "0".PadLeft(32, "0"), False)
+        estatus = ReaderPE4Sup.EscribeTarjeta(True, _llaveTKZ, 6, "0".PadLeft(32, "0"), False)
         If Not Mid(estatus, 1, 2) = "OK" Then
             lb_info.Text += Space(2) & ReaderPE4Sup.Estatus & vbCrLf
             MsgBox("Error Write")
@@ -970,19 +970,19 @@ Public Class Personalizacion
         End If
 
         'Encriptar el tipo de tag
-        estatus = ReaderPE4Sup.GrabaPg8910Saldos(_bloqueEncriptado, "F3CA6F13C60E")
+        estatus = ReaderPE4Sup.GrabaPg8910Saldos(_bloqueEncriptado, _llaveTKZ)
         If Not Mid(estatus, 1, 2) = "OK" Then
             Exit Sub
         End If
 
-        estatus = ReaderPE4Sup.EscribeTarjeta(True, "F3CA6F13C60E", 12, "0".PadLeft(32, "0"), False)
+        estatus = ReaderPE4Sup.EscribeTarjeta(True, _llaveTKZ, 12, "0".PadLeft(32, "0"), False)
         If Not Mid(estatus, 1, 2) = "OK" Then
             lb_info.Text += Space(2) & ReaderPE4Sup.Estatus & vbCrLf
             MsgBox("Error Write")
             Exit Sub
         End If
 
-        estatus = ReaderPE4Sup.EscribeTarjeta(True, "F3CA6F13C60E", 14, "0".PadLeft(32, "0"), False)
+        estatus = ReaderPE4Sup.EscribeTarjeta(True, _llaveTKZ, 14, "0".PadLeft(32, "0"), False)
         If Not Mid(estatus, 1, 2) = "OK" Then
             lb_info.Text += Space(2) & ReaderPE4Sup.Estatus & vbCrLf
             MsgBox("Error Write")

@@ -18,8 +18,8 @@ Friend Class frmInicializar
     'claves
     Private _llaveFabrica As String = "FFFFFFFFFFFF"
     ''' <summary>
-    ''' Key A written into every trailer this form sets. It must stay 12 hex digits and equal the
-    ''' first 12 digits of the trailer literal in Timer1_Tick and the first Cb_KeyActual entry.
+    ''' Key A written into every trailer this form sets, and the first Cb_KeyActual entry. It must
+    ''' stay 12 hex digits and equal the first 12 digits of the trailer literal in Timer1_Tick.
     ''' </summary>
     Private _llaveControles As String = "F3CA6F13C60E"
     Private _llaveSector As Char = "A"c
@@ -397,7 +397,7 @@ Friend Class frmInicializar
         ' Block 4 is the first block of sector 1, so authenticating there shows which key sector 1
         ' accepts. The factory key is tried first. LlaveParaLeer records the key that worked, and
         ' the trailer step uses it to tell whether the key still has to change.
-        If Mid(ReaderPE4Sup.LeeTarjeta(True, "FFFFFFFFFFFF", 4, False), 1, 2) <> "OK" Then
+        If Mid(ReaderPE4Sup.LeeTarjeta(True, _llaveFabrica, 4, False), 1, 2) <> "OK" Then
             ' Under MIFARE a failed authentication leaves the card needing to be selected again,
             ' so the UID is requested before the retry with _llaveControles.
             ReaderPE4Sup.SolicitaUID()
@@ -414,12 +414,12 @@ Friend Class frmInicializar
                 LlaveParaLeer = _llaveControles
             End If
         Else
-            LlaveParaLeer = "FFFFFFFFFFFF"
+            LlaveParaLeer = _llaveFabrica
         End If
 
         Dim LlaveParaLeer2 As String
         ' Same key test for sector 2, through block 8.
-        If Mid(ReaderPE4Sup.LeeTarjeta(True, "FFFFFFFFFFFF", 8, False), 1, 2) <> "OK" Then
+        If Mid(ReaderPE4Sup.LeeTarjeta(True, _llaveFabrica, 8, False), 1, 2) <> "OK" Then
             ReaderPE4Sup.SolicitaUID()
             If Mid(ReaderPE4Sup.LeeTarjeta(True, _llaveControles, 8, False), 1, 2) <> "OK" Then
                 ReaderPE4Sup.Beep(5)
@@ -433,12 +433,12 @@ Friend Class frmInicializar
                 LlaveParaLeer2 = _llaveControles
             End If
         Else
-            LlaveParaLeer2 = "FFFFFFFFFFFF"
+            LlaveParaLeer2 = _llaveFabrica
         End If
 
         Dim LlaveParaLeer3 As String
         ' Same key test for sector 3, through block 12.
-        If Mid(ReaderPE4Sup.LeeTarjeta(True, "FFFFFFFFFFFF", 12, False), 1, 2) <> "OK" Then
+        If Mid(ReaderPE4Sup.LeeTarjeta(True, _llaveFabrica, 12, False), 1, 2) <> "OK" Then
             ReaderPE4Sup.SolicitaUID()
             If Mid(ReaderPE4Sup.LeeTarjeta(True, _llaveControles, 12, False), 1, 2) <> "OK" Then
                 ReaderPE4Sup.Beep(5)
@@ -452,20 +452,20 @@ Friend Class frmInicializar
                 LlaveParaLeer3 = _llaveControles
             End If
         Else
-            LlaveParaLeer3 = "FFFFFFFFFFFF"
+            LlaveParaLeer3 = _llaveFabrica
         End If
 
         ' Only sectors that still accept the factory key get a new trailer. The 32 hex digits
         ' follow the MIFARE Classic trailer layout: key A in the first 12 digits (equal to
         ' _llaveControles), access bytes in the next 8, and key B in the last 12. Blocks 7, 11 and
         ' 15 are the trailers of sectors 1, 2 and 3.
-        If LlaveParaLeer = "FFFFFFFFFFFF" Then
+        If LlaveParaLeer = _llaveFabrica Then
             ReaderPE4Sup.EscribeTarjeta(True, LlaveParaLeer, 7, "F3CA6F13C60EFF078069FFFFFFFFFFFF", False)
         End If
-        If LlaveParaLeer2 = "FFFFFFFFFFFF" Then
+        If LlaveParaLeer2 = _llaveFabrica Then
             ReaderPE4Sup.EscribeTarjeta(True, LlaveParaLeer2, 11, "F3CA6F13C60EFF078069FFFFFFFFFFFF", False)
         End If
-        If LlaveParaLeer3 = "FFFFFFFFFFFF" Then
+        If LlaveParaLeer3 = _llaveFabrica Then
             ReaderPE4Sup.EscribeTarjeta(True, LlaveParaLeer3, 15, "F3CA6F13C60EFF078069FFFFFFFFFFFF", False)
         End If
 
@@ -916,8 +916,8 @@ Friend Class frmInicializar
 
         Cb_KeyActual.Items.Clear()
 
-        Cb_KeyActual.Items.Add("F3CA6F13C60E")
-        Cb_KeyActual.Items.Add("FFFFFFFFFFFF")
+        Cb_KeyActual.Items.Add(_llaveControles)
+        Cb_KeyActual.Items.Add(_llaveFabrica)
         Cb_KeyActual.SelectedIndex = 0
         cboTipoTag.SelectedIndex = 0
 
