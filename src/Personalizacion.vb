@@ -1015,7 +1015,6 @@ Public Class Personalizacion
     End Sub
 
     Private Sub Button1_Click(sender As Object, e As EventArgs) Handles Button1.Click
-        Cerrar()
         Me.Close()
     End Sub
 End Class

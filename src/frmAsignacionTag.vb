@@ -167,8 +167,7 @@ Public Class frmAsignacionTag
 
         Try
             Dim R As Integer 'Return value
-            ' Errors are shown and swallowed, so the Close that follows in btnCancelar_Click still
-            ' runs.
+            ' Errors are shown and swallowed, so the form still closes.
             R = rf_ClosePort()
         Catch ex As Exception
             MessageBox.Show(ex.Message)
@@ -856,7 +855,6 @@ Public Class frmAsignacionTag
 
 #Region "Eventos"
     Private Sub btnCancelar_Click(sender As Object, e As EventArgs) Handles btnCancelar.Click
-        CerrarPuerto()
         Me.Close()
     End Sub
     Private Sub frmAsignacionTag_Load(sender As Object, e As EventArgs) Handles MyBase.Load

@@ -967,7 +967,6 @@ Friend Class frmInicializar
 
     Private Sub LinkLabel2_LinkClicked(ByVal sender As System.Object, ByVal e As System.Windows.Forms.LinkLabelLinkClickedEventArgs) Handles LinkLabel2.LinkClicked
 
-        Cerrar()
         Me.Close()
 
     End Sub
