@@ -892,7 +892,7 @@ Public Class frmAsignacionTag
             ' read-only, so this runs when code sets its Text, e.g. picking a row narrows the grid
             ' to that name and clearing it restores the full list. Brackets make [, ], * and %
             ' literal, and single quotes are doubled.
-            _dvLista.RowFilter = String.Format("{0} LIKE '*{1}*'", "Nombre", System.Text.RegularExpressions.Regex.Replace(strUser, "[\[\]\*%]", "[$0]").Replace("'", "''"))
+            _dvLista.RowFilter = String.Format("{0} LIKE '*{1}*'", "Nombre", EscaparLike(strUser))
         End If
     End Sub
     Private Sub EscuchaTags_Tick(sender As Object, e As EventArgs) Handles EscuchaTags.Tick

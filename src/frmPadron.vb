@@ -197,7 +197,7 @@ Public Class frmPadron
         Else
             ' The * on both sides makes this a substring match. Brackets make [, ], * and % literal,
             ' and single quotes are doubled so a name like O'Neil stays inside the literal.
-            Dim _expresion As String = String.Format("{0} LIKE '*{1}*'", "Nombre", System.Text.RegularExpressions.Regex.Replace(_filtro, "[\[\]\*%]", "[$0]").Replace("'", "''"))
+            Dim _expresion As String = String.Format("{0} LIKE '*{1}*'", "Nombre", EscaparLike(_filtro))
             With _dvLista
                 .RowFilter = _expresion
             End With
@@ -220,7 +220,7 @@ Public Class frmPadron
                 .RowFilter = CStr(True)
             End With
         Else
-            Dim _expresion As String = String.Format("{0} LIKE '*{1}*'", "Nombre", System.Text.RegularExpressions.Regex.Replace(_filtro, "[\[\]\*%]", "[$0]").Replace("'", "''"))
+            Dim _expresion As String = String.Format("{0} LIKE '*{1}*'", "Nombre", EscaparLike(_filtro))
             With _dvListaNegra
                 .RowFilter = _expresion
             End With

@@ -1,5 +1,4 @@
 Imports System.Windows.Forms
-Imports System.Text.RegularExpressions
 Imports Negocio
 Imports EnsambladoTag
 
@@ -138,7 +137,7 @@ Public Class frmUsuarioConsulta
             Dim campo As String = "Nombre"
             ' Brackets make [, ], * and % literal in a DataView LIKE, and doubled quotes keep the
             ' literal closed; "O'Neil 50%" becomes "O''Neil 50[%]".
-            Dim texto As String = Regex.Replace(_valor, "[\[\]\*%]", "[$0]").Replace("'", "''")
+            Dim texto As String = EscaparLike(_valor)
             Dim valor As String = String.Format("{0} LIKE '*{1}*'", campo, texto)
             With _dvLista
                 .RowFilter = valor
